@@ -82,6 +82,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub BackgroundcolorFillsTransparentPixelsOnConvertAndCancelKeepsIt()
         Dim output = Path.Combine(folder, "out.h")
+        ' Setting the open dialog's colour picks it there, as a click on a swatch does.
         ClickAndAnswer(form.Button3, Sub(d)
                                          form.ColorDialog1.Color = Color.FromArgb(255, 0, 0)
                                          Press(d, "Cancel")

@@ -11,7 +11,11 @@ ByVal Back As System.Drawing.Color) As Image
     End Function
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-            PictureBox1.Load(OpenFileDialog1.FileName)
+            Try
+                PictureBox1.Load(OpenFileDialog1.FileName)
+            Catch
+                MsgBox("Not a valid image: " & OpenFileDialog1.FileName)
+            End Try
         End If
     End Sub
 
@@ -40,7 +44,13 @@ ByVal Back As System.Drawing.Color) As Image
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Dim sourceImage As Image = Image.FromFile(OpenFileDialog1.FileName)
+        Dim sourceImage As Image
+        Try
+            sourceImage = Image.FromFile(OpenFileDialog1.FileName)
+        Catch
+            MsgBox("Please load a valid image first.")
+            Exit Sub
+        End Try
         Dim bmp As Bitmap = New Bitmap(sourceImage.Width, sourceImage.Height)
         Dim g As Graphics = Graphics.FromImage(bmp)
         ' Filling first makes transparent pixels show the chosen background.

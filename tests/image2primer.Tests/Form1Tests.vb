@@ -24,6 +24,9 @@ Public Class Form1Tests
             bmp.SetPixel(1, 2, Color.FromArgb(128, 128, 128))
             bmp.Save(picture, Imaging.ImageFormat.Png)
         End Using
+        ' Mono's file dialogs would else open in the folder that they last used, which an earlier test has deleted.
+        form.OpenFileDialog1.InitialDirectory = folder
+        form.SaveFileDialog1.InitialDirectory = folder
         form.Show()
     End Sub
 
@@ -32,14 +35,16 @@ Public Class Form1Tests
         Directory.Delete(folder, True)
     End Sub
 
-    ' Clicks a button of the form; the dialog that it opens is handed to answer.
-    Private Sub ClickAndAnswer(button As Button, answer As Action(Of Form))
+    ' Clicks a button of the form; each dialog that it opens in turn is handed to the next answer.
+    Private Sub ClickAndAnswer(button As Button, ParamArray answers As Action(Of Form)())
+        Dim answered As New List(Of Form)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
-                                   Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot form)
+                                   Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot form AndAlso Not answered.Contains(f))
                                    If dialog Is Nothing Then Return
-                                   timer.Stop()
-                                   answer(dialog)
+                                   answered.Add(dialog)
+                                   If answered.Count = answers.Length Then timer.Stop()
+                                   answers(answered.Count - 1)(dialog)
                                End Sub
         timer.Start()
         button.PerformClick()
@@ -71,8 +76,13 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub LoadImageShowsThePictureAndCancelLoadsNothing()
+    Public Sub LoadImageShowsThePictureAndCancelOrABadFileLoadsNothing()
         ClickAndAnswer(form.Button1, Sub(d) Press(d, "Cancel"))
+        Assert.Null(form.PictureBox1.Image)
+
+        Dim bad = Path.Combine(folder, "bad.png")
+        File.WriteAllText(bad, "not an image")
+        ClickAndAnswer(form.Button1, Sub(d) Pick(d, bad, "Open"), Sub(d) Press(d, "OK"))
         Assert.Null(form.PictureBox1.Image)
 
         LoadPicture()
@@ -101,8 +111,9 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ConvertSavesByteSwappedRgb565ColumnsBottomUpAndCancelSavesNothing()
+    Public Sub ConvertSavesByteSwappedRgb565ColumnsBottomUpAndCancelOrNoImageSavesNothing()
         Dim output = Path.Combine(folder, "out.h")
+        ClickAndAnswer(form.Button2, Sub(d) Press(d, "OK"))
         LoadPicture()
         Dim offered As String = Nothing
         ClickAndAnswer(form.Button2, Sub(d)

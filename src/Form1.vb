@@ -4,9 +4,12 @@ Public Class Form1
 ByVal Back As System.Drawing.Color) As Image
         Dim returnImage As New Bitmap(Source.Width, Source.Height)
         Dim g As Graphics = Graphics.FromImage(returnImage)
-        g.FillRectangle(New SolidBrush(Back), 0, 0, _
+        Dim brush As New SolidBrush(Back)
+        g.FillRectangle(brush, 0, 0, _
            Source.Width, Source.Height)
-        g.DrawImage(Source, 0, 0)
+        g.DrawImage(Source, 0, 0, Source.Width, Source.Height)
+        brush.Dispose()
+        g.Dispose()
         Return returnImage
     End Function
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -54,8 +57,12 @@ ByVal Back As System.Drawing.Color) As Image
         Dim bmp As Bitmap = New Bitmap(sourceImage.Width, sourceImage.Height)
         Dim g As Graphics = Graphics.FromImage(bmp)
         ' Filling first makes transparent pixels show the chosen background.
-        g.FillRectangle(New SolidBrush(bkgcol), 0, 0, bmp.Width, bmp.Height)
+        Dim brush As New SolidBrush(bkgcol)
+        g.FillRectangle(brush, 0, 0, bmp.Width, bmp.Height)
         g.DrawImage(sourceImage, 0, 0, bmp.Width, bmp.Height)
+        brush.Dispose()
+        g.Dispose()
+        sourceImage.Dispose()
 
         Dim str As String = ""
 
@@ -66,6 +73,7 @@ ByVal Back As System.Drawing.Color) As Image
             Next y
             str &= Chr(13) + Chr(10)
         Next x
+        bmp.Dispose()
 
         ' The extension is kept, so pic.png exports as pic.png.h.
         SaveFileDialog1.FileName = My.Computer.FileSystem.GetName(OpenFileDialog1.FileName) & ".h"

@@ -34,15 +34,15 @@ ByVal Back As System.Drawing.Color) As Image
         G = (63 * pixelColor.G / 255)
         B = (31 * pixelColor.B / 255)
 
-        Dim e As Integer = 0
+        Dim colorCode As Integer = 0
         ' The high RGB565 byte (red, upper green) is stored low and the low byte (lower green,
         ' blue) high, so pure red gives 0x00F8.
-        e += (Int(G / 8) And &H7)
-        e += ((G And &H7) * &H2000)
-        e += ((R And &H1F) * &H8)
-        e += ((B And &H1F) * &H100)
+        colorCode += (Int(G / 8) And &H7)
+        colorCode += ((G And &H7) * &H2000)
+        colorCode += ((R And &H1F) * &H8)
+        colorCode += ((B And &H1F) * &H100)
 
-        Return e
+        Return colorCode
     End Function
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click

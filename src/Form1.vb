@@ -71,7 +71,7 @@ ByVal Back As System.Drawing.Color) As Image
             For y As Integer = bmp.Height - 1 To 0 Step -1
                 str &= "0x" & (GetColorCode(bmp.GetPixel(x, y))).ToString("X4") & ", "
             Next y
-            str &= Chr(13) + Chr(10)
+            str &= vbCrLf
         Next x
         bmp.Dispose()
 
